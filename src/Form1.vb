@@ -58,14 +58,14 @@ Public Class Form1
                 & " UNION ALL " & vbCrLf _
                 & " SELECT 'SUMMER-CSMA' BRANCH, [ID], ID OLD_ID, DISABLE, [LEVEL], GL_LEVEL, GROUP_ID, DEP, MANAGER_FLAG, ACCOUNT_FLAG, PROCESS01_FLAG, PART_CODE_FLAG, EDIT_ASSET_STATUS, 'SUMMER.CSMetal_AME' DB " & vbCrLf _
                 & " FROM SUMMER.CSMetal_AME.dbo.CS_USER "
-        ElseIf Server = "Summer NAVA" Then
+        ElseIf Server = "Summer Nava" Then
             sqlconn.ConnectionString = "workstation id=appws01.example;packet size=4096;user id=" + CFUser + ";password=" + CFPasswd + ";data source=SUMMER;persist security info=False;initial catalog=CSMetal_NAVA"
             SQL2 = " SELECT 'SUMMER-CSMN' BRANCH, [ID], ID OLD_ID, DISABLE, [LEVEL], GL_LEVEL, GROUP_ID, DEP, MANAGER_FLAG, ACCOUNT_FLAG, PROCESS01_FLAG, PART_CODE_FLAG, EDIT_ASSET_STATUS, 'SUMMER.CSMetal_NAVA' DB " & vbCrLf _
                 & " FROM SUMMER.CSMetal_NAVA.dbo.CS_USER " & vbCrLf _
                 & " UNION ALL " & vbCrLf _
                 & " SELECT 'SUMMER-CSMN-NS' BRANCH, [ID], ID OLD_ID, DISABLE, [LEVEL], GL_LEVEL, GROUP_ID, DEP, MANAGER_FLAG, ACCOUNT_FLAG, PROCESS01_FLAG, PART_CODE_FLAG, EDIT_ASSET_STATUS, 'SUMMER.CSMetal_NS' DB " & vbCrLf _
                 & " FROM SUMMER.CSMetal_NS.dbo.CS_USER "
-        ElseIf Server = "Summer SRI" Then
+        ElseIf Server = "Summer Sriracha" Then
             sqlconn.ConnectionString = "workstation id=appws01.example;packet size=4096;user id=" + CFUser + ";password=" + CFPasswd + ";data source=SUMMER;persist security info=False;initial catalog=CSMetal_SRI"
             SQL2 = " SELECT 'SUMMER-CSMS' BRANCH, [ID], ID OLD_ID, DISABLE, [LEVEL], GL_LEVEL, GROUP_ID, DEP, MANAGER_FLAG, ACCOUNT_FLAG, PROCESS01_FLAG, PART_CODE_FLAG, EDIT_ASSET_STATUS, 'SUMMER.CSMetal_SRI' DB " & vbCrLf _
                 & " FROM SUMMER.CSMetal_SRI.dbo.CS_USER "
