@@ -58,7 +58,14 @@ Namespace DevExpress.XtraGrid
             Dim split As New SplitContainer With {.Dock = DockStyle.Fill, .Orientation = Orientation.Horizontal}
             split.Panel1.Controls.Add(MainView.Attach(master))
             For Each node As GridLevelNode In LevelTree.Nodes
-                split.Panel2.Controls.Add(node.LevelTemplate.Attach(New BindingSource(master, node.RelationName)))
+                ' Mono's BindingSource does not follow a relation to the current row: the detail rows are filtered here.
+                Dim relation = CType(DataSource, DataSet).Relations(node.RelationName)
+                Dim detail As New BindingSource(DataSource, relation.ChildTable.TableName)
+                Dim showDetail = Sub() detail.Filter = "[" & relation.ChildColumns(0).ColumnName & "] = '" & If(master.Current Is Nothing, "",
+                    CType(master.Current, DataRowView)(relation.ParentColumns(0).ColumnName).ToString().Replace("'", "''")) & "'"
+                AddHandler master.CurrentChanged, Sub(sender, args) showDetail()
+                AddHandler master.ListChanged, Sub(sender, args) showDetail()
+                split.Panel2.Controls.Add(node.LevelTemplate.Attach(detail))
             Next
             EmbeddedNavigator.BindingSource = master
             Controls.Add(split)
@@ -173,14 +180,21 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 Dim checkEdit = TryCast(column.ColumnEdit, RepositoryItemCheckEdit)
                 Dim gridColumn As DataGridViewColumn = New DataGridViewTextBoxColumn
                 If checkEdit IsNot Nothing Then
-                    gridColumn = New DataGridViewCheckBoxColumn With {.TrueValue = checkEdit.ValueChecked,
-                        .FalseValue = If(checkEdit.ValueUnchecked, DBNull.Value), .IndeterminateValue = checkEdit.ValueGrayed}
+                    gridColumn = New DataGridViewCheckBoxColumn With {.CellTemplate = New CheckEditCell With {
+                        .TrueValue = checkEdit.ValueChecked, .FalseValue = If(checkEdit.ValueUnchecked, DBNull.Value)}}
                 End If
                 gridColumn.Name = column.Name
                 gridColumn.DataPropertyName = column.FieldName
                 gridColumn.HeaderText = column.Caption
                 Grid.Columns.Add(gridColumn)
             Next
+            ' An emptied cell stores a null, as .NET's DataGridView does and Mono's does not.
+            AddHandler Grid.CellEndEdit, Sub(sender, e)
+                                             Dim row As DataRowView = Source(e.RowIndex)
+                                             Dim field = Grid.Columns(e.ColumnIndex).DataPropertyName
+                                             If "".Equals(row(field)) Then row(field) = DBNull.Value
+                                         End Sub
+            AddHandler Grid.CellBeginEdit, Sub(sender, e) CType(Source(e.RowIndex), DataRowView).BeginEdit()
             AddHandler Grid.RowValidating, Sub(sender, e) e.Cancel = Not PostRow(e.RowIndex)
             AddHandler Grid.Validating, Sub(sender, e) e.Cancel = Grid.CurrentRow IsNot Nothing AndAlso Not PostRow(Grid.CurrentRow.Index)
             AddHandler Grid.Enter, Sub(sender, e) GridControl.RaiseFocusedViewChanged(Me)
@@ -208,6 +222,19 @@ Namespace DevExpress.XtraGrid.Views.Grid
             RaiseEvent RowUpdated(Me, New RowObjectEventArgs(rowHandle, row))
             Return True
         End Function
+
+        ' A check box that stores TrueValue or FalseValue: Mono's check box cell reads and writes Booleans only.
+        Private Class CheckEditCell
+            Inherits DataGridViewCheckBoxCell
+
+            Protected Overrides Function GetValue(ByVal rowIndex As Integer) As Object
+                Return Equals(MyBase.GetValue(rowIndex), TrueValue)
+            End Function
+
+            Protected Overrides Function SetValue(ByVal rowIndex As Integer, ByVal value As Object) As Boolean
+                Return MyBase.SetValue(rowIndex, If(True.Equals(value) OrElse "True".Equals(value), TrueValue, FalseValue))
+            End Function
+        End Class
 
         Public Function IsMasterRowEmpty(ByVal rowHandle As Integer) As Boolean
             Dim row As DataRowView = Source(rowHandle)
