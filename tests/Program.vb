@@ -73,6 +73,7 @@ Public Class UserSession
         GetType(CS_User_Manager.Form1).Assembly.EntryPoint.Invoke(Nothing, {New String() {}})
         timer.Dispose()
         If Failure IsNot Nothing Then Throw New Exception("The session failed: " & Failure.Message, Failure)
+        If Not Started Then Throw New Exception("The main window did not show.")
     End Sub
 
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)

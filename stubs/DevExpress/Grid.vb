@@ -68,6 +68,7 @@ Namespace DevExpress.XtraGrid
                 split.Panel2.Controls.Add(node.LevelTemplate.Attach(detail))
             Next
             EmbeddedNavigator.BindingSource = master
+            AddHandler EmbeddedNavigator.AddNewItem.Click, Sub(sender, args) master.MoveLast()
             Controls.Add(split)
             split.BringToFront()
         End Sub
@@ -159,7 +160,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
     Public Class GridView
         Inherits BaseView
 
-        Private Grid As DataGridView
+        Private Grid As ViewGrid
         Private Source As BindingSource
 
         Public ReadOnly Property Appearance As New GridViewAppearances
@@ -172,7 +173,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
         Friend Overrides Function Attach(ByVal source As BindingSource) As Control
             Me.Source = source
-            Grid = New DataGridView With {.Name = Name, .Dock = DockStyle.Fill, .AutoGenerateColumns = False,
+            Grid = New ViewGrid With {.View = Me, .Name = Name, .Dock = DockStyle.Fill, .AutoGenerateColumns = False,
                 .AllowUserToAddRows = False, .AllowUserToDeleteRows = False, .DataSource = source}
             If Appearance.HeaderPanel.Options.UseFont Then Grid.ColumnHeadersDefaultCellStyle.Font = Appearance.HeaderPanel.Font
             If Appearance.HeaderPanel.Options.UseTextOptions Then Grid.ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
@@ -195,18 +196,38 @@ Namespace DevExpress.XtraGrid.Views.Grid
                                              If "".Equals(row(field)) Then row(field) = DBNull.Value
                                          End Sub
             AddHandler Grid.CellBeginEdit, Sub(sender, e) CType(Source(e.RowIndex), DataRowView).BeginEdit()
-            AddHandler Grid.RowValidating, Sub(sender, e) e.Cancel = Not PostRow(e.RowIndex)
             AddHandler Grid.Validating, Sub(sender, e) e.Cancel = Grid.CurrentRow IsNot Nothing AndAlso Not PostRow(Grid.CurrentRow.Index)
             AddHandler Grid.Enter, Sub(sender, e) GridControl.RaiseFocusedViewChanged(Me)
             Return Grid
         End Function
+
+        ' Mono's DataGridView raises no RowValidating: the current row is posted before the current cell leaves it.
+        Private Class ViewGrid
+            Inherits DataGridView
+
+            Public View As GridView
+
+            Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
+                Dim leaving = CurrentCell IsNot Nothing AndAlso rowIndex <> CurrentCell.RowIndex
+                Dim adding = leaving AndAlso CurrentCell.RowIndex < View.Source.Count AndAlso CType(View.Source(CurrentCell.RowIndex), DataRowView).IsNew
+                If leaving AndAlso Not View.PostRow(CurrentCell.RowIndex) Then Return False
+                If Not MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick) Then Return False
+                If adding Then ' Mono's DataGridView shows a committed new row twice until its list is read again.
+                    DataSource = Nothing
+                    DataSource = View.Source
+                    CurrentCell = Rows(rowIndex).Cells(columnIndex)
+                End If
+                Return True
+            End Function
+        End Class
 
         ' Commits a changed row: ValidateRow first, whose ErrorText is shown when it leaves Valid False, then RowUpdated.
         Private Function PostRow(ByVal rowHandle As Integer) As Boolean
             If rowHandle < 0 OrElse rowHandle >= Source.Count Then Return True
             Dim row As DataRowView = Source(rowHandle)
             Grid.EndEdit()
-            If Not (row.IsNew OrElse row.IsEdit) Then Return True
+            If Not (row.IsNew OrElse row.Row.HasVersion(DataRowVersion.Proposed) AndAlso row.Row.Table.Columns.Cast(Of DataColumn)().Any(
+                Function(c) Not Equals(row.Row(c, DataRowVersion.Proposed), row.Row(c, DataRowVersion.Current)))) Then Return True
             Dim args As New ValidateRowEventArgs(rowHandle, row)
             RaiseEvent ValidateRow(Me, args)
             If Not args.Valid Then
