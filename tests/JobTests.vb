@@ -36,19 +36,22 @@ Public Class JobTests
     <Fact>
     Public Sub AddedUserGetsLevel5InEveryBranchAndIsInsertedThere()
         Using server As New StandIn
+            server.AddUser("u1", "1", Wellgrow)
             Dim levels As List(Of String) = Nothing
             Dim session As New UserSession("Wellgrow", Sub(form)
                                                            UserSession.Navigator(form).AddNewItem.PerformClick()
-                                                           UserSession.Edit(form, "GridView1", 0, "colID", "new1")
-                                                           UserSession.Edit(form, "GridView1", 0, "colPASSWORD", "pw")
-                                                           UserSession.Edit(form, "GridView1", 0, "colDEPARTMENT_ID", "D7")
-                                                           UserSession.Save(form)
+                                                           UserSession.Edit(form, "GridView1", 1, "colID", "new1")
+                                                           UserSession.Edit(form, "GridView1", 1, "colPASSWORD", "pw")
+                                                           UserSession.Edit(form, "GridView1", 1, "colDEPARTMENT_ID", "D7")
+                                                           UserSession.MoveTo(form, "GridView1", 0)
+                                                           UserSession.MoveTo(form, "GridView1", 1)
                                                            levels = UserSession.Cells(form, "GridView2", "colLEVEL")
+                                                           UserSession.Save(form)
                                                        End Sub)
             Assert.Equal({Saved}, session.Messages)
             Assert.Equal({"5", "5", "5", "5"}, levels)
             For Each table In Wellgrow
-                Assert.Equal("new1 pw D7 5", String.Join(" ", server.Execute("SELECT [ID], [PASSWORD], DEPARTMENT_ID, [LEVEL] FROM " & table).Single()))
+                Assert.Equal("new1 pw D7 5", String.Join(" ", server.Execute("SELECT [ID], [PASSWORD], DEPARTMENT_ID, [LEVEL] FROM " & table & " WHERE [ID] = @p0", "new1").Single()))
             Next
         End Using
     End Sub

@@ -123,6 +123,12 @@ Public Class UserSession
         grid.EndEdit()
     End Sub
 
+    ' Clicks a row of a view; leaving a row commits it.
+    Public Shared Sub MoveTo(ByVal form As Form, ByVal view As String, ByVal row As Integer)
+        Dim grid = CType(Find(form, view), DataGridView)
+        grid.CurrentCell = grid.Rows(row).Cells(0)
+    End Sub
+
     ' Clicks a check box cell of a view.
     Public Shared Sub Check(ByVal form As Form, ByVal view As String, ByVal row As Integer, ByVal column As String)
         Dim grid = CType(Find(form, view), DataGridView)
