@@ -113,26 +113,25 @@ Public Class UserSession
         Return form.Controls.Find(name, True).Single()
     End Function
 
-    ' Types a value into a cell of a view, as the user does.
-    Public Shared Sub Edit(ByVal form As Form, ByVal view As String, ByVal row As Integer, ByVal column As String, ByVal value As String)
+    ' Clicks a cell of a view: the current cell moves there, and leaving a row commits it.
+    Public Shared Function Click(ByVal form As Form, ByVal view As String, ByVal row As Integer, ByVal column As String) As DataGridView
         Dim grid = CType(Find(form, view), DataGridView)
         grid.Focus()
         grid.CurrentCell = grid.Rows(row).Cells(column)
+        Return grid
+    End Function
+
+    ' Types a value into a cell of a view, as the user does.
+    Public Shared Sub Edit(ByVal form As Form, ByVal view As String, ByVal row As Integer, ByVal column As String, ByVal value As String)
+        Dim grid = Click(form, view, row, column)
         grid.BeginEdit(True)
         grid.EditingControl.Text = value
         grid.EndEdit()
     End Sub
 
-    ' Clicks a row of a view; leaving a row commits it.
-    Public Shared Sub MoveTo(ByVal form As Form, ByVal view As String, ByVal row As Integer)
-        Dim grid = CType(Find(form, view), DataGridView)
-        grid.CurrentCell = grid.Rows(row).Cells(0)
-    End Sub
-
     ' Clicks a check box cell of a view.
     Public Shared Sub Check(ByVal form As Form, ByVal view As String, ByVal row As Integer, ByVal column As String)
-        Dim grid = CType(Find(form, view), DataGridView)
-        grid.CurrentCell = grid.Rows(row).Cells(column)
+        Dim grid = Click(form, view, row, column)
         grid.BeginEdit(False)
         Dim cell = CType(grid.CurrentCell, IDataGridViewEditingCell)
         cell.EditingCellFormattedValue = True
