@@ -129,6 +129,15 @@ Public Class UserSession
         grid.EndEdit()
     End Sub
 
+    ' Appends a user with the navigator and types its ID, PASSWORD "pw" and DEPARTMENT_ID "D7".
+    Public Shared Sub Append(ByVal form As Form, ByVal id As String)
+        Navigator(form).AddNewItem.PerformClick()
+        Dim row = CType(Find(form, "GridView1"), DataGridView).RowCount - 1
+        Edit(form, "GridView1", row, "colID", id)
+        Edit(form, "GridView1", row, "colPASSWORD", "pw")
+        Edit(form, "GridView1", row, "colDEPARTMENT_ID", "D7")
+    End Sub
+
     ' Clicks a check box cell of a view.
     Public Shared Sub Check(ByVal form As Form, ByVal view As String, ByVal row As Integer, ByVal column As String)
         Dim grid = Click(form, view, row, column)
