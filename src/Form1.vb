@@ -215,17 +215,22 @@ Public Class Form1
         Dim sqlcmd1 As SqlCommand
         Dim sqlcmd2 As SqlCommand
         Dim sqlcmd3 As SqlCommand
+        Dim sqltran As SqlTransaction
 
         Try
             sqlconn.Open()
+            sqltran = sqlconn.BeginTransaction()
 
             sqlcmd1 = sqlconn.CreateCommand()
+            sqlcmd1.Transaction = sqltran
             sqlcmd1.CommandText = SQL1
 
             sqlcmd2 = sqlconn.CreateCommand()
+            sqlcmd2.Transaction = sqltran
             sqlcmd2.CommandText = SQL2
 
             sqlcmd3 = sqlconn.CreateCommand()
+            sqlcmd3.Transaction = sqltran
             sqlcmd3.CommandText = SQL3
 
             If sqlcmd1.CommandText <> "" Then
@@ -237,6 +242,8 @@ Public Class Form1
             If sqlcmd3.CommandText <> "" Then
                 sqlcmd3.ExecuteNonQuery()
             End If
+            sqltran.Commit()
+
 
             DataTable1.AcceptChanges()
             DataTable2.AcceptChanges()

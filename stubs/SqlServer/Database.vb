@@ -75,6 +75,17 @@ Public Class Database
         Return results
     End Function
 
+    ' A transaction holds the file for its session, whose thread runs it, until it is committed or rolled back.
+    Public Sub BeginTransaction()
+        Threading.Monitor.Enter(Connection)
+        Execute("BEGIN", New Dictionary(Of String, Object), "", "")
+    End Sub
+
+    Public Sub EndTransaction(ByVal commit As Boolean)
+        Execute(If(commit, "COMMIT", "ROLLBACK"), New Dictionary(Of String, Object), "", "")
+        Threading.Monitor.Exit(Connection)
+    End Sub
+
     ' Splits a batch into statements (a SELECT after UNION ALL goes on with its statement) and names each table
     ' server.catalog.table: four parts drop dbo, one part takes the login's; DELETE name gets its FROM.
     Private Shared Function Rewrite(ByVal sql As String, ByVal login As String) As List(Of Statement)

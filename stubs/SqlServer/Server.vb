@@ -26,6 +26,8 @@ Class Session
     Private ReadOnly Database As Database
     Private ServerName As String = ""
     Private Catalog As String = ""
+    Private InTransaction As Boolean
+    Private Shared LastTransaction As Long
 
     Public Sub New(ByVal client As TcpClient, ByVal database As Database)
         Me.Client = client
@@ -53,6 +55,8 @@ Class Session
                         Dim parameters As New Dictionary(Of String, Object)
                         Dim sql = ReadRpc(message, parameters)
                         Send(Answer(sql, parameters))
+                    Case &HE ' transaction manager request, after ALL_HEADERS: begin, commit or roll back
+                        Send(Transact(BitConverter.ToUInt16(message, BitConverter.ToInt32(message, 0))))
                     Case &H6 ' attention
                         Dim tokens As New BinaryWriter(New MemoryStream)
                         WriteDone(tokens, &H20, 0, 0)
@@ -61,6 +65,7 @@ Class Session
             Loop
         Catch ex As IOException
         Finally
+            If InTransaction Then Database.EndTransaction(False)
             Client.Close()
         End Try
     End Sub
@@ -215,6 +220,27 @@ Class Session
             tokens.Write(1)
             WriteDone(tokens, 2, 0, 0)
         End Try
+        Return tokens
+    End Function
+
+    ' Begins (request 5), commits (7) or rolls back (8) the session's transaction; the ENVCHANGE names its descriptor.
+    Private Function Transact(ByVal request As Integer) As BinaryWriter
+        Dim tokens As New BinaryWriter(New MemoryStream)
+        tokens.Write(CByte(&HE3))
+        tokens.Write(CUShort(11))
+        If request = 5 Then
+            Database.BeginTransaction()
+            LastTransaction += 1
+            tokens.Write(New Byte() {8, 8})
+            tokens.Write(LastTransaction)
+            tokens.Write(CByte(0))
+        Else
+            Database.EndTransaction(request = 7)
+            tokens.Write(New Byte() {If(request = 7, 9, 10), 0, 8})
+            tokens.Write(LastTransaction)
+        End If
+        InTransaction = request = 5
+        WriteDone(tokens, 0, 0, 0)
         Return tokens
     End Function
 
