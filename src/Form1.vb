@@ -244,6 +244,13 @@ Public Class Form1
             End If
             sqltran.Commit()
 
+            ' The saved rows are found by their new IDs from now on
+            For Each row2 As DataRow In DataTable2.Select()
+                row2("OLD_ID") = row2("ID")
+            Next
+            For Each row1 As DataRow In DataTable1.Select()
+                row1("OLD_ID") = row1("ID")
+            Next
 
             DataTable1.AcceptChanges()
             DataTable2.AcceptChanges()

@@ -36,20 +36,20 @@ Public Class JobTests
     <Fact>
     Public Sub AddedUserGetsLevel5InEveryBranchAndIsInsertedThere()
         Using server As New StandIn
-            server.AddUser("u1", "1", Wellgrow)
+            server.AddUser("u1", "1", "SUMMER.CSMetal_NAVA.dbo.CS_USER")
             Dim levels As List(Of String) = Nothing
-            Dim session As New UserSession("Wellgrow", Sub(form)
-                                                           UserSession.Append(form, "new1")
-                                                           UserSession.Click(form, "GridView1", 0, "colID")
-                                                           UserSession.Click(form, "GridView1", 1, "colID")
-                                                           levels = UserSession.Cells(form, "GridView2", "colLEVEL")
-                                                           UserSession.Save(form)
-                                                       End Sub)
-            Assert.Equal({Saved}, session.Messages)
-            Assert.Equal({"5", "5", "5", "5"}, levels)
-            For Each table In Wellgrow
-                Assert.Equal("new1 pw D7 5", String.Join(" ", server.Execute("SELECT [ID], [PASSWORD], DEPARTMENT_ID, [LEVEL] FROM " & table & " WHERE [ID] = @p0", "new1").Single()))
-            Next
+            Dim session As New UserSession("Summer Nava", Sub(form)
+                                                              UserSession.Append(form, "new1")
+                                                              UserSession.Click(form, "GridView1", 0, "colID")
+                                                              UserSession.Click(form, "GridView1", 1, "colID")
+                                                              levels = UserSession.Cells(form, "GridView2", "colLEVEL")
+                                                              UserSession.Save(form)
+                                                              UserSession.Edit(form, "GridView2", 1, "colLEVEL", "3")
+                                                              UserSession.Save(form)
+                                                          End Sub)
+            Assert.Equal({Saved, Saved}, session.Messages)
+            Assert.Equal({"5", "5"}, levels)
+            Assert.Equal({"new1 pw D7 5", "new1 pw D7 3"}, {"SUMMER.CSMetal_NAVA.dbo.CS_USER", "SUMMER.CSMetal_NS.dbo.CS_USER"}.Select(Function(table) String.Join(" ", server.Execute("SELECT [ID], [PASSWORD], DEPARTMENT_ID, [LEVEL] FROM " & table & " WHERE [ID] = @p0", "new1").Single())))
         End Using
     End Sub
 
@@ -61,10 +61,12 @@ Public Class JobTests
                                                        UserSession.Edit(form, "GridView1", 0, "colID", "u9")
                                                        UserSession.Edit(form, "GridView1", 0, "colNAME", "Renamed")
                                                        UserSession.Save(form)
+                                                       UserSession.Edit(form, "GridView1", 0, "colNAME", "Renamed again")
+                                                       UserSession.Save(form)
                                                    End Sub)
-            Assert.Equal({Saved}, session.Messages)
-            Assert.Equal("u9 Renamed 1", Rows(server, "CSMN.CSMetal_NAVA.dbo.CS_USER"))
-            Assert.Equal("u9 Renamed 1", Rows(server, "CSMN.CSMetal_NS.dbo.CS_USER"))
+            Assert.Equal({Saved, Saved}, session.Messages)
+            Assert.Equal("u9 Renamed again 1", Rows(server, "CSMN.CSMetal_NAVA.dbo.CS_USER"))
+            Assert.Equal("u9 Renamed again 1", Rows(server, "CSMN.CSMetal_NS.dbo.CS_USER"))
         End Using
     End Sub
 
