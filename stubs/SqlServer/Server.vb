@@ -235,9 +235,9 @@ Class Session
             tokens.Write(LastTransaction)
             tokens.Write(CByte(0))
         Else
-            Database.EndTransaction(request = 7)
             tokens.Write(New Byte() {If(request = 7, 9, 10), 0, 8})
             tokens.Write(LastTransaction)
+            Database.EndTransaction(request = 7)
         End If
         InTransaction = request = 5
         WriteDone(tokens, 0, 0, 0)
