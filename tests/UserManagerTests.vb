@@ -1,4 +1,4 @@
-Public Class JobTests
+Public Class UserManagerTests
     Private Const Saved As String = "บันทึกข้อมูลเรียบร้อยแล้ว"
     Private Shared ReadOnly Wellgrow As String() = {"CSMW.CSMetal_WELLGROW.dbo.CS_USER", "CSMB.CSMetal_BLANKING.dbo.CS_USER", "CSMI.CSMetal_BOI.dbo.CS_USER", "CSMA.CSMetal_AME.dbo.CS_USER"}
 
@@ -139,12 +139,13 @@ Public Class JobTests
         Using server As New StandIn
             Dim shown As New List(Of Boolean)
             Dim session As New UserSession("Nava", Sub(form)
+                                                       shown.Add(UserSession.Navigator(form).Visible)
                                                        UserSession.Find(form, "GridView2").Focus()
                                                        shown.Add(UserSession.Navigator(form).Visible)
                                                        UserSession.Find(form, "GridView1").Focus()
                                                        shown.Add(UserSession.Navigator(form).Visible)
                                                    End Sub)
-            Assert.Equal({False, True}, shown)
+            Assert.Equal({True, False, True}, shown)
         End Using
     End Sub
 End Class

@@ -71,6 +71,7 @@ Namespace DevExpress.XtraGrid
             AddHandler EmbeddedNavigator.AddNewItem.Click, Sub(sender, args) master.MoveLast()
             Controls.Add(split)
             split.BringToFront()
+            ActiveControl = split.Panel1.Controls(0) ' the main view has the focus first, as in XtraGrid
         End Sub
 
         Friend Sub RaiseFocusedViewChanged(ByVal view As BaseView)
